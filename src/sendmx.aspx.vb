@@ -91,7 +91,7 @@ Public Class sendmx
             Try
 
                 RecuperaInformacion()
-                If Not (_intSitio = 3 And _strAsunto = "SOLOPARABASEDEDATOS" And _strEdad = "500") Then
+                If Not (_intSitio = 3 And _strAsunto = ".:: CONTACTANOS ::.SOLOPARABASEDEDATOS" And _strEdad = "500") Then
                     _boolEnviado = EnviaMail()
                 End If
                 AgregaDatos()
@@ -217,7 +217,7 @@ Public Class sendmx
                 _strPaginaOrigen = "NO DEFINIDO"
         End Select
 
-        If _intSitio = 3 And _strAsunto = "SOLOPARABASEDEDATOS" And _strEdad = "500" Then
+        If _intSitio = 3 And _strAsunto = ".:: CONTACTANOS ::.SOLOPARABASEDEDATOS" And _strEdad = "500" Then
             ObjCorreoDAO.RegistraComunidadMedica(_Nombre_RM, _Apellido_Paterno_RM, _Apellido_Materno_RM, _Especialidad_RM, _Cedula_RM, _Cedula_esp_RM, _Cedula_subesp_RM, _Domicilio_Tipo_RM, _Direccion_RM, _Colonia_RM, _CPostal_RM, _Ciudad_RM, _Estado_RM, _Pais_RM, _Telefono_RM, _Fax_RM, _Email_RM, _Recibir_Informacion_RM)
             _boolEnviado = True
         Else
