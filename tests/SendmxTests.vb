@@ -94,7 +94,7 @@ Public Class SendmxTests
     <Fact>
     Public Sub Mail_that_cannot_go_is_logged_and_the_row_still_stored()
         Dim marca = Guid.NewGuid().ToString("N")
-        Dim inicio = New FileInfo(Bitacora).Length
+        Dim inicio = If(File.Exists(Bitacora), New FileInfo(Bitacora).Length, 0)
         Dim r = Envia("hdn_sitio", "1", "hdn_asunto", marca, "txt_nombre", "Sin correo", "txt_email", "", "txt_comentarios", "Hola")
 
         Assert.Equal("http://www.noticias-salud.example/gracias.aspx?strmsg=False", r.Destino)
