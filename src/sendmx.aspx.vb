@@ -143,7 +143,7 @@ Public Class sendmx
             log.debug("--------------------------------------------------------------")
             log.debug("FINALIZA SECUENCIA DE ENVIO - ENVIADO ( " & CType(_boolEnviado, String) & " )")
             log.debug("--------------------------------------------------------------")
-            Response.Redirect(_strAction)
+            If _strAction <> "" Then Response.Redirect(_strAction)
         End If
     End Sub
 
@@ -157,7 +157,7 @@ Public Class sendmx
                 .Remitente = IIf(_intSitio = 5, (ConfigurationManager.AppSettings("RN_NOM_SIMIINFORMA").ToString + " <" + ConfigurationManager.AppSettings("RN_MAIL_SIMIINFORMA").ToString + "> "), _stnombre + " <" + _stremail + ">").ToString
                 .bodyHTML = True
                 .Asunto = _strAsunto
-                .Destinatario = IIf(_intSitio = 5, _stremail, Utilerias.GetDestinatario(_intSitio)).ToString
+                .Destinatario = IIf(_intSitio = 5, New MailAddress(_stremail).Address, Utilerias.GetDestinatario(_intSitio)).ToString
                 .CC = Utilerias.GetAllCC(_intSitio)
                 .CCO = Utilerias.GetAllCCo(_intSitio)
                 .STMPServer = ConfigurationManager.AppSettings("STMPServer")

@@ -74,6 +74,10 @@ Public Class SendmxTests
         Assert.Contains("<a href=""http://www.noticias-salud.example/nota.aspx?id=12"">", correo)
         Assert.Contains("Te va a servir", correo)
         Assert.Equal({"Luis", "amigo@correo.example", ".:: CONTACTANOS ::." & marca, "www.noticias-salud.example", "Te va a servir", ""}, Contacto(".:: CONTACTANOS ::." & marca))
+
+        'El amigo es una sola direccion: una lista en txt_email no lleva el correo a varios
+        Dim lista = Envia("hdn_sitio", "5", "hdn_asunto", marca, "txt_nombre", "Luis", "txt_email", "uno@correo.example, dos@correo.example", "txt_comentarios", "Les va a servir", "txt_grado", "http://www.noticias-salud.example/nota.aspx?id=12")
+        Assert.All(lista.Correos, Sub(c) Assert.DoesNotMatch("X-RcptTo: [^\n]*,", c))
     End Sub
 
     <Fact>
