@@ -99,7 +99,7 @@ Public Class sendmx
                 _strAction = ConfigurationManager.AppSettings("TERMINA")
 
                 If _intSitio = 1 Then
-                    _strAction = "http://www.noticias-salud.example/gracias.aspx?strmsg=" & CType(_boolEnviado, String)
+                    _strAction = "http://www.noticias-salud.example/gracias.aspx?strmsg=" & _boolEnviado
                 ElseIf _intSitio = 2 Then
                     _strAction = "http://www.asociacion-civil.example/gracias-contacto.html"
                 ElseIf _intSitio = 3 Or _intSitio = 33 Or _intSitio = 31 Or _intSitio = 35 Or _intSitio = 6 Then
@@ -141,7 +141,7 @@ Public Class sendmx
                 Response.Write("HA OCURRIDO UN ERROR AL ENVIAR LOS DATOS, POR FAVOR INTENTA NUEVAMENTE!!!")
             End Try
             log.debug("--------------------------------------------------------------")
-            log.debug("FINALIZA SECUENCIA DE ENVIO - ENVIADO ( " & CType(_boolEnviado, String) & " )")
+            log.debug("FINALIZA SECUENCIA DE ENVIO - ENVIADO ( " & _boolEnviado & " )")
             log.debug("--------------------------------------------------------------")
             If _strAction <> "" Then Response.Redirect(_strAction)
         End If
@@ -504,7 +504,7 @@ Public Class sendmx
         If _stnombre <> "" Then log.debug("Nombre: " + _stnombre)
         If _stremail <> "" Then log.debug("Email: " + _stremail)
         If _strcomentarios <> "" Then log.debug("Comentarios: " + _strcomentarios)
-        log.debug("Sitio: " & CInt(_intSitio))
+        log.debug("Sitio: " & _intSitio)
         If _strAsunto <> "" Then log.debug("Asunto: " + _strAsunto)
         If _strDireccion <> "" Then log.debug("Direccion: " + _strDireccion)
         If _strCiudad <> "" Then log.debug("Ciudad: " + _strCiudad)
