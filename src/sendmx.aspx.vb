@@ -157,7 +157,7 @@ Public Class sendmx
                 .Remitente = IIf(_intSitio = 5, (ConfigurationManager.AppSettings("RN_NOM_SIMIINFORMA").ToString + " <" + ConfigurationManager.AppSettings("RN_MAIL_SIMIINFORMA").ToString + "> "), _stnombre + " <" + _stremail + ">").ToString
                 .bodyHTML = True
                 .Asunto = _strAsunto
-                .Destinatario = IIf(_intSitio = 5, New MailAddress(_stremail).Address, Utilerias.GetDestinatario(_intSitio)).ToString
+                .Destinatario = If(_intSitio = 5, New MailAddress(_stremail).Address, Utilerias.GetDestinatario(_intSitio))
                 .CC = Utilerias.GetAllCC(_intSitio)
                 .CCO = Utilerias.GetAllCCo(_intSitio)
                 .STMPServer = ConfigurationManager.AppSettings("STMPServer")
